@@ -13,8 +13,6 @@ Partial Class PaymentForSuccess
     Implements IRequiresSessionState
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim ErrorMessage As String = ""
-        Dim NewpaymentTransactionId As String = ""
         If Not IsPostBack Then
 
             Dim requestData As String = Request("data")
