@@ -17,7 +17,7 @@ Partial Class PaymentForSuccess
 
             Dim requestData As String = Request("data")
             ' Missing or whitespace-only data skips decoding, so nothing is shown or logged.
-            If (Not IsNothing(requestData) AndAlso requestData.Trim.Length <> "0") Then
+            If (Not IsNothing(requestData) AndAlso requestData.Trim.Length <> 0) Then
 
                 Try
                     ' Malformed Base64 or JSON throws here and lands in the catch, which logs it
